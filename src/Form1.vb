@@ -14,7 +14,9 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing only hides the window; the tray icon and timer keep running.
+        ' Closing by the user only hides the window; the tray icon and timer keep running. Exit
+        ' (Application.Exit) lets the close through, so the program ends.
+        If e.CloseReason = CloseReason.ApplicationExitCall Then Exit Sub
         e.Cancel = True ' Cancel the quit
         Me.Hide() ' So form1 is not on the screen
         Me.ShowInTaskbar = False ' So your program is not shown in the taskbar
@@ -127,6 +129,7 @@ Public Class Form1
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         Me.ShowInTaskbar = True
+        NotifyIcon1.Visible = False ' Takes the tray icon away here, not later on Mono's finalizer thread
         Application.Exit()
     End Sub
 
