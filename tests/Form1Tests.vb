@@ -80,6 +80,7 @@ Public Class Form1Tests
         Assert.True(form.Timer1.Enabled)
         Assert.False(program.Join(500), "closing the window ended the program")
 
+        ' Exit with the window shown again, where a cancelled close would stop it.
         form.Invoke(New MethodInvoker(AddressOf form.ShowToolStripMenuItem.PerformClick))
         form.Invoke(New MethodInvoker(AddressOf form.ExitToolStripMenuItem.PerformClick))
         Assert.True(program.Join(10000), "Exit did not end the program")
