@@ -15,8 +15,8 @@ Public Class Form1
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing by the user only hides the window; the tray icon and timer keep running. Exit
-        ' (Application.Exit) lets the close through, so the program ends.
-        If e.CloseReason = CloseReason.ApplicationExitCall Then Exit Sub
+        ' (Application.Exit) and a log off or shutdown let the close through, so the program ends.
+        If e.CloseReason = CloseReason.ApplicationExitCall Or e.CloseReason = CloseReason.WindowsShutDown Then Exit Sub
         e.Cancel = True ' Cancel the quit
         Me.Hide() ' So form1 is not on the screen
         Me.ShowInTaskbar = False ' So your program is not shown in the taskbar
@@ -74,10 +74,11 @@ Public Class Form1
                 RichTextBox1.AppendText(Ticks)
                 ListView1.Items.Add(Ticks)
             Next
+            ' With no port left there is no balloon below, so the stored list is emptied here.
+            If SearchTicks.Count = 0 Then tekst = SearchTicks : ComName = RichTextBox1.Text
         End If
-        ' A length above 5 means the list holds at least one item, so Items(0) below exists. tekst
-        ' and ComName are only updated here.
-        If RichTextBox1.Text <> ComName And RichTextBox1.TextLength > 5 Then
+        ' Any text means the list holds at least one item, so Items(0) below exists.
+        If RichTextBox1.Text <> ComName And RichTextBox1.TextLength > 0 Then
             ' Only if there is any change in the richtextbox1 show the ballontip
             NotifyIcon1.BalloonTipText = RichTextBox1.Text()
             NotifyIcon1.ShowBalloonTip(2000)

@@ -79,6 +79,9 @@ Public Class Form1Tests
         Assert.False(form.Visible)
         Assert.True(form.Timer1.Enabled)
         Assert.False(program.Join(500), "closing the window ended the program")
+        Dim logOff As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+        form.Invoke(New MethodInvoker(Sub() GetType(Form).GetMethod("OnFormClosing", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {logOff})))
+        Assert.False(logOff.Cancel, "a log off was cancelled")
 
         ' Exit with the window shown again, where a cancelled close would stop it.
         form.Invoke(New MethodInvoker(AddressOf form.ShowToolStripMenuItem.PerformClick))
