@@ -116,7 +116,7 @@ Public Class Form1
     ''' <summary>
     ''' This handles Timer1.Tick, so the scan repeats every 4000 ms.
     ''' </summary>
-    Private Sub ShowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         timer1_tick()
     End Sub
 
@@ -149,7 +149,7 @@ Public Class Form1
         System.Diagnostics.Process.Start(InternetLink)
     End Sub
 
-    Private Sub ShowToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowToolStripMenuItem.Click
+    Private Sub ShowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowToolStripMenuItem.Click
         ' Makes the form1 visible again
 
         Me.Show()
