@@ -28,61 +28,61 @@ Public Class Form1
         Call timer1_tick() ' Timer1_tick = Hvad der skal ske i det langsomt tikkende ur. Dette er et sub ikke en event
     End Sub
     Private Sub timer1_tick()
-        Dim SearchTicks As New List(Of String)
+        Dim PortNames As New List(Of String)
         For i As Integer = 0 To My.Computer.Ports.SerialPortNames.Count - 1
-            SearchTicks.Add(My.Computer.Ports.SerialPortNames.Item(i))
+            PortNames.Add(My.Computer.Ports.SerialPortNames.Item(i))
         Next
         ' Only a change in the number of ports rebuilds the list. With an equal count the display
         ' stays as it is.
-        If SearchTicks.Count > tekst.Count Then
+        If PortNames.Count > tekst.Count Then
             ' Something have been connected so more tokes is found
-            Call SortList(SearchTicks)
+            Call SortList(PortNames)
             RichTextBox1.Clear()
             ListView1.Items.Clear()
             NotifyIcon1.Text = "Comlist"
-            For Each Ticks As String In SearchTicks
+            For Each PortName As String In PortNames
                 Dim ny As Boolean = True
                 ' On the first scan tekst is empty, so every port counts as new and Pname ends as
                 ' the last port in sorted order.
-                For Each Tick As String In tekst
-                    If Tick = Ticks Then ny = False : Exit For
+                For Each ListedPortName As String In tekst
+                    If ListedPortName = PortName Then ny = False : Exit For
                 Next
                 If ny Then
-                    Pname = Ticks
-                    Ticks = Ticks & " (NY)"
-                    NotifyIcon1.Text = "Comlist Version: " & Application.ProductVersion & vbNewLine & "NY: " & Ticks & "!"
+                    Pname = PortName
+                    PortName = PortName & " (NY)"
+                    NotifyIcon1.Text = "Comlist Version: " & Application.ProductVersion & vbNewLine & "NY: " & PortName & "!"
                 End If
-                Ticks = Ticks & Constants.vbCrLf
-                RichTextBox1.AppendText(Ticks)
-                ListView1.Items.Add(Ticks)
+                PortName = PortName & Constants.vbCrLf
+                RichTextBox1.AppendText(PortName)
+                ListView1.Items.Add(PortName)
 
             Next
-        ElseIf SearchTicks.Count < tekst.Count Then
-            Call SortList(SearchTicks)
+        ElseIf PortNames.Count < tekst.Count Then
+            Call SortList(PortNames)
             ' Something have been disconnected so less tokes is found                                    
             RichTextBox1.Clear()
             ListView1.Items.Clear()
             NotifyIcon1.Text = "Comlist"
-            For Each Ticks As String In SearchTicks
+            For Each PortName As String In PortNames
                 ' Pname keeps the port last marked new, so it stays marked after another port
                 ' disconnects.
-                If Ticks = Pname Then
-                    Ticks = Ticks & " (NY)"
-                    NotifyIcon1.Text = "Comlist Version: " & Application.ProductVersion & vbNewLine & "NY: " & Ticks & "!"
+                If PortName = Pname Then
+                    PortName = PortName & " (NY)"
+                    NotifyIcon1.Text = "Comlist Version: " & Application.ProductVersion & vbNewLine & "NY: " & PortName & "!"
                 End If
-                Ticks = Ticks & Constants.vbCrLf
-                RichTextBox1.AppendText(Ticks)
-                ListView1.Items.Add(Ticks)
+                PortName = PortName & Constants.vbCrLf
+                RichTextBox1.AppendText(PortName)
+                ListView1.Items.Add(PortName)
             Next
             ' With no port left there is no balloon below, so the stored list is emptied here.
-            If SearchTicks.Count = 0 Then tekst = SearchTicks : ComName = RichTextBox1.Text
+            If PortNames.Count = 0 Then tekst = PortNames : ComName = RichTextBox1.Text
         End If
         ' Any text means the list holds at least one item, so Items(0) below exists.
         If RichTextBox1.Text <> ComName And RichTextBox1.TextLength > 0 Then
             ' Only if there is any change in the richtextbox1 show the ballontip
             NotifyIcon1.BalloonTipText = RichTextBox1.Text()
             NotifyIcon1.ShowBalloonTip(2000)
-            tekst = SearchTicks ' Updates the global varible count so it knows if any changes
+            tekst = PortNames ' Updates the global varible count so it knows if any changes
             ComName = RichTextBox1.Text
             ' Ændre højde i form1 taget fra FormV 1
             Dim okpunkthøjde As Rectangle = ListView1.Items(0).GetBounds(ItemBoundsPortion.Entire)
@@ -92,20 +92,20 @@ Public Class Form1
             Me.Height = y + 35
         End If
     End Sub
-    Private Sub SortList(ByRef searchticks As List(Of String))
+    Private Sub SortList(ByRef portnames As List(Of String))
         ' The sort shit I made up so I can sort COM1 - COM10 - COM11
         ' and not COM1 - COM11 - COM2 - COM21 ... You get the idea :)
 
-        For i As Integer = 0 To searchticks.Count - 1
+        For i As Integer = 0 To portnames.Count - 1
             ' Pad every digit run to 10 digits so a plain string sort gives natural order, e.g.
             ' "COM2" becomes "COM0000000002", which sorts before "COM0000000010" (from "COM10").
-            searchticks(i) = System.Text.RegularExpressions.Regex.Replace(searchticks(i), "\d+", AddressOf padnumbers)
+            portnames(i) = System.Text.RegularExpressions.Regex.Replace(portnames(i), "\d+", AddressOf padnumbers)
         Next
-        searchticks.Sort()
-        For ii As Integer = 0 To searchticks.Count - 1
+        portnames.Sort()
+        For ii As Integer = 0 To portnames.Count - 1
             ' Strip the padding again. The lookbehind stops zeros after a digit being removed, and
             ' at least one digit always stays, so "COM0000000010" becomes "COM10".
-            searchticks(ii) = System.Text.RegularExpressions.Regex.Replace(searchticks(ii), "(?<!\d)0+(\d+)", "$1")
+            portnames(ii) = System.Text.RegularExpressions.Regex.Replace(portnames(ii), "(?<!\d)0+(\d+)", "$1")
         Next
     End Sub
     Private Function padnumbers(ByVal m As System.Text.RegularExpressions.Match) As String
