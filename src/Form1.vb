@@ -52,7 +52,7 @@ Public Class Form1
                     PortName = PortName & " (NY)"
                     NotifyIcon1.Text = "Comlist Version: " & Application.ProductVersion & vbNewLine & "NY: " & PortName & "!"
                 End If
-                PortName = PortName & Constants.vbCrLf
+                PortName = PortName & vbCrLf
                 RichTextBox1.AppendText(PortName)
                 ListView1.Items.Add(PortName)
 
@@ -70,7 +70,7 @@ Public Class Form1
                     PortName = PortName & " (NY)"
                     NotifyIcon1.Text = "Comlist Version: " & Application.ProductVersion & vbNewLine & "NY: " & PortName & "!"
                 End If
-                PortName = PortName & Constants.vbCrLf
+                PortName = PortName & vbCrLf
                 RichTextBox1.AppendText(PortName)
                 ListView1.Items.Add(PortName)
             Next
@@ -80,16 +80,14 @@ Public Class Form1
         ' Any text means the list holds at least one item, so Items(0) below exists.
         If RichTextBox1.Text <> ComName And RichTextBox1.TextLength > 0 Then
             ' Only if there is any change in the richtextbox1 show the ballontip
-            NotifyIcon1.BalloonTipText = RichTextBox1.Text()
+            NotifyIcon1.BalloonTipText = RichTextBox1.Text
             NotifyIcon1.ShowBalloonTip(2000)
             tekst = PortNames ' Updates the global varible count so it knows if any changes
             ComName = RichTextBox1.Text
             ' Ændre højde i form1 taget fra FormV 1
             Dim okpunkthøjde As Rectangle = ListView1.Items(0).GetBounds(ItemBoundsPortion.Entire)
-            Dim y As Integer = okpunkthøjde.Height
-            y = y * ListView1.Items.Count
             ' Form height is item height times item count plus 35, e.g. 4 items of 17 px give 103.
-            Me.Height = y + 35
+            Me.Height = okpunkthøjde.Height * ListView1.Items.Count + 35
         End If
     End Sub
     Private Sub SortList(ByRef portnames As List(Of String))
@@ -109,8 +107,7 @@ Public Class Form1
         Next
     End Sub
     Private Function padnumbers(ByVal m As System.Text.RegularExpressions.Match) As String
-        Dim v As String = m.ToString
-        Return v.PadLeft(10, "0"c)
+        Return m.ToString.PadLeft(10, "0"c)
     End Function
 
     ''' <summary>
